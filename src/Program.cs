@@ -51,7 +51,7 @@ namespace Sys
                 if (!bResult) Console.WriteLine(strCall + " failed.");
                 return bResult;
             }
-            USB5630E_AI_ResetParam(hDevice, ref AIParam);
+            Check(USB5630E_AI_ResetParam(hDevice, ref AIParam), "USB5630E_AI_ResetParam");
             AIParam.nSampleMode = USB5630E_AI_SAMPMODE_CONTINUOUS;
             IntPtr hEvent = CreateEvent(null, false, false, null);
             if (Check(USB5630E_AI_InitTask(hDevice, ref AIParam, hEvent), "USB5630E_AI_InitTask")

@@ -1,5 +1,5 @@
 Namespace Sys
-Module USB5630ERSV
+Public Module USB5630ERSV
 
     ''' <summary>
     ''' Declare marshals the Boolean result as a 4-byte Win32 BOOL, so any nonzero return reads as
@@ -44,16 +44,16 @@ Module USB5630ERSV
     Public Const USB5630E_FILE_BASEMODE_END As Integer = 2
 
     '---File I/O Access ---
-    Public Declare Function USB5630E_FILE_Create Lib "USB5630E.dll" (ByRef strFileName As String, ByVal nOptMode As Integer) As IntPtr
-    Public Declare Function USB5630E_FILE_Read Lib "USB5630E.dll" (ByVal hFile As IntPtr, ByRef pDataBuffer As IntPtr, ByVal nSizeBytes As UInteger) As UInteger
-    Public Declare Function USB5630E_FILE_Write Lib "USB5630E.dll" (ByVal hFile As IntPtr, ByRef pDataBuffer As IntPtr, ByVal nSizeBytes As UInteger) As UInteger
+    Public Declare Function USB5630E_FILE_Create Lib "USB5630E.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal strFileName As String, ByVal nOptMode As Integer) As IntPtr
+    Public Declare Function USB5630E_FILE_Read Lib "USB5630E.dll" (ByVal hFile As IntPtr, ByVal pDataBuffer As IntPtr, ByVal nSizeBytes As UInteger) As UInteger
+    Public Declare Function USB5630E_FILE_Write Lib "USB5630E.dll" (ByVal hFile As IntPtr, ByVal pDataBuffer As IntPtr, ByVal nSizeBytes As UInteger) As UInteger
     Public Declare Function USB5630E_FILE_GetLength Lib "USB5630E.dll" (ByVal hFile As IntPtr) As ULong
     ''' <summary>
     ''' nOffsetBytes is a signed 64-bit value, so it can carry negative offsets and positions past 4
     ''' GB, matching the 64-bit length from USB5630E_FILE_GetLength.
     ''' </summary>
     Public Declare Function USB5630E_FILE_SetOffset Lib "USB5630E.dll" (ByVal hFile As IntPtr, ByVal nOffsetBytes As Long, ByVal nBaseMode As Integer) As Boolean
-    Public Declare Function USB5630E_FILE_GetDiskFreeBytes Lib "USB5630E.dll" (ByRef strDiskName As String) As ULong
+    Public Declare Function USB5630E_FILE_GetDiskFreeBytes Lib "USB5630E.dll" (<MarshalAs(UnmanagedType.LPStr)> ByVal strDiskName As String) As ULong
     Public Declare Function USB5630E_FILE_Release Lib "USB5630E.dll" (ByVal hFile As IntPtr) As Boolean
 
     '---Auxiliary Functions---
@@ -79,7 +79,7 @@ Module USB5630ERSV
     ''' <summary>
     ''' nUnitType takes one of the USB5630E_UNIT_TYPE constants above.
     ''' </summary>
-    Public Declare Function USB5630E_AUX_GetCPUTime Lib "USB5630E.dll" (ByVal nUnitType As Integer, ByRef pRetUnitType As Integer, ByRef strUnitType As String) As Double
+    Public Declare Function USB5630E_AUX_GetCPUTime Lib "USB5630E.dll" (ByVal nUnitType As Integer, ByRef pRetUnitType As Integer, ByRef strUnitType As SByte) As Double
 
 End Module
 End Namespace

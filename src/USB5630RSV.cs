@@ -239,7 +239,7 @@ namespace Sys
 				...strUnitType 时间系数字符
 		 */
 		[DllImport("USB5630.DLL")]
-		public static extern double USB5630_USB5630_AUX_GetCPUTime(
+		public static extern double USB5630_AUX_GetCPUTime(
 				int nUnitType,		//! USB5630_UNIT_TYPE_NS    等共8种
 				ref int pRetUnitType,
 				ref sbyte strUnitType	//! 如果为AUTO 将返还合适的单位类型。

@@ -1144,3 +1144,215 @@ BOOL FN(AO_ScaleVoltToBin)(RANGE_INFO *pRangeInfo, unsigned short *nBinArray, do
     *pSampsScaled = nScaleSamps;
     return 1;
 }
+
+/* ---- calibration ---- */
+
+BOOL FN(AI_SelfCal)(void *hDevice)
+{
+    return card(hDevice) != NULL; /* the simulated converter has no error to trim */
+}
+
+BOOL FN(AO_EnableCal)(void *hDevice, BOOL bEnable)
+{
+    struct card *c = card(hDevice);
+    if (!c)
+        return 0;
+    c->ao.cal_en = bEnable != 0;
+    return 1;
+}
+
+static BOOL set_trim(void *hDevice, U32 nChannel, int which, U32 nValue)
+{
+    struct card *c = card(hDevice);
+    if (!c || !c->ao.cal_en || nChannel >= AO_MAX_CHANNELS)
+        return 0;
+    c->ao.trim[nChannel][which] = nValue;
+    return 1;
+}
+
+BOOL FN(AO_SetCalOffset)(void *hDevice, U32 nChannel, U32 nOffset)
+{
+    return set_trim(hDevice, nChannel, 0, nOffset);
+}
+
+BOOL FN(AO_SetCalGain)(void *hDevice, U32 nChannel, U32 nGain)
+{
+    return set_trim(hDevice, nChannel, 1, nGain);
+}
+
+static BOOL cal_data(void *hDevice, U32 nChannel, unsigned char *nOffset, unsigned char *nGain, U32 nSampRangeCount,
+                     int write)
+{
+    struct card *c = card(hDevice);
+    if (!c || nChannel >= AO_MAX_CHANNELS || nSampRangeCount > AO_RANGES)
+        return 0;
+    if (write) {
+        memcpy(c->ao.cal[nChannel][0], nOffset, nSampRangeCount);
+        memcpy(c->ao.cal[nChannel][1], nGain, nSampRangeCount);
+    } else {
+        memcpy(nOffset, c->ao.cal[nChannel][0], nSampRangeCount);
+        memcpy(nGain, c->ao.cal[nChannel][1], nSampRangeCount);
+    }
+    return 1;
+}
+
+BOOL FN(AO_ReadCalData)(void *hDevice, U32 nChannel, unsigned char *nOffset, unsigned char *nGain, U32 nSampRangeCount)
+{
+    return cal_data(hDevice, nChannel, nOffset, nGain, nSampRangeCount, 0);
+}
+
+BOOL FN(AO_WriteCalData)(void *hDevice, U32 nChannel, unsigned char *nOffset, unsigned char *nGain, U32 nSampRangeCount)
+{
+    return cal_data(hDevice, nChannel, nOffset, nGain, nSampRangeCount, 1);
+}
+
+/* ---- identity ---- */
+
+BOOL FN(DEV_GetPhysIdx)(void *hDevice, U32 *pPhysIdx)
+{
+    struct card *c = card(hDevice);
+    if (!c)
+        return 0;
+    *pPhysIdx = c->phys;
+    return 1;
+}
+
+BOOL FN(DEV_SetPhysIdx)(void *hDevice, U32 nPhysIdx)
+{
+    struct card *c = card(hDevice);
+    if (!c)
+        return 0;
+    c->phys = nPhysIdx;
+    return 1;
+}
+
+BOOL FN(DEV_GetVersion)(void *hDevice, U32 *pDllVer, U32 *pDriverVer, U32 *pFirmwareVer)
+{
+    if (!card(hDevice))
+        return 0;
+    *pDllVer = *pDriverVer = *pFirmwareVer = STUB_VERSION;
+    return 1;
+}
+
+BOOL FN(DEV_GetSerialNum)(void *hDevice, U32 *pSerialNum)
+{
+    struct card *c = card(hDevice);
+    if (!c)
+        return 0;
+    *pSerialNum = 0x56300001 + c->idx;
+    return 1;
+}
+
+BOOL FN(DEV_GetUserPID)(void *hDevice, U32 *pUserPID)
+{
+    struct card *c = card(hDevice);
+    if (!c)
+        return 0;
+    *pUserPID = c->userPID;
+    return 1;
+}
+
+BOOL FN(DEV_SetUserPID)(void *hDevice, U32 nUserPID)
+{
+    struct card *c = card(hDevice);
+    if (!c)
+        return 0;
+    c->userPID = nUserPID;
+    return 1;
+}
+
+/* ---- files: a handle is the file descriptor plus one ---- */
+
+void *FN(FILE_Create)(const char *strFileName, int nOptMode)
+{
+    static const int flags[] = {
+        [FILE_OPTMODE_CREATE_NEW] = O_CREAT | O_EXCL,
+        [FILE_OPTMODE_CREATE_ALWAYS] = O_CREAT | O_TRUNC,
+        [FILE_OPTMODE_OPEN_EXISTING] = 0,
+        [FILE_OPTMODE_OPEN_ALWAYS] = O_CREAT,
+    };
+    int fd;
+    if (nOptMode < FILE_OPTMODE_CREATE_NEW || nOptMode > FILE_OPTMODE_OPEN_ALWAYS)
+        return NULL;
+    fd = open(strFileName, O_RDWR | flags[nOptMode], 0644);
+    return fd < 0 ? NULL : (void *)(intptr_t)(fd + 1);
+}
+
+static int file_fd(void *hFile)
+{
+    return (int)(intptr_t)hFile - 1;
+}
+
+U32 FN(FILE_Read)(void *hFile, void *pDataBuffer, U32 nSizeBytes)
+{
+    ssize_t n = read(file_fd(hFile), pDataBuffer, nSizeBytes);
+    return n < 0 ? 0 : n;
+}
+
+U32 FN(FILE_Write)(void *hFile, void *pDataBuffer, U32 nSizeBytes)
+{
+    ssize_t n = write(file_fd(hFile), pDataBuffer, nSizeBytes);
+    return n < 0 ? 0 : n;
+}
+
+unsigned long long FN(FILE_GetLength)(void *hFile)
+{
+    struct stat st;
+    return fstat(file_fd(hFile), &st) ? 0 : st.st_size;
+}
+
+BOOL FN(FILE_SetOffset)(void *hFile, long long nOffsetBytes, int nBaseMode)
+{
+    static const int whence[] = {SEEK_SET, SEEK_CUR, SEEK_END};
+    if (nBaseMode < 0 || nBaseMode > 2)
+        return 0;
+    return lseek(file_fd(hFile), nOffsetBytes, whence[nBaseMode]) >= 0;
+}
+
+unsigned long long FN(FILE_GetDiskFreeBytes)(const char *strDiskName)
+{
+    struct statvfs st;
+    return statvfs(strDiskName, &st) ? 0 : (unsigned long long)st.f_bavail * st.f_frsize;
+}
+
+BOOL FN(FILE_Release)(void *hFile)
+{
+    return close(file_fd(hFile)) == 0;
+}
+
+/* ---- helpers ---- */
+
+BOOL FN(AUX_kbhit)(void)
+{
+    return _kbhit() != 0;
+}
+
+char FN(AUX_getch)(void)
+{
+    return (char)_getch();
+}
+
+BOOL FN(AUX_DelayTime)(U32 nMicrosecond)
+{
+    struct timespec ts = {nMicrosecond / 1000000, nMicrosecond % 1000000 * 1000L};
+    while (nanosleep(&ts, &ts) && errno == EINTR)
+        ;
+    return 1;
+}
+
+/* Time of the monotonic clock; AUTO (or any other code) takes the largest unit that counts at least one. */
+double FN(AUX_GetCPUTime)(int nUnitType, int *pRetUnitType, char *strUnitType)
+{
+    static const char *const names[] = {"ns", "us", "ms", "s", "m", "h", "d"};
+    static const double ns[] = {1, 1e3, 1e6, 1e9, 60e9, 3600e9, 86400e9};
+    struct timespec ts;
+    double t;
+    clock_gettime(CLOCK_MONOTONIC, &ts);
+    t = ts.tv_sec * 1e9 + ts.tv_nsec;
+    if (nUnitType < 0 || nUnitType > UNIT_TYPE_D)
+        for (nUnitType = UNIT_TYPE_D; nUnitType > 0 && t < ns[nUnitType]; nUnitType--)
+            ;
+    *pRetUnitType = nUnitType;
+    strcpy(strUnitType, names[nUnitType]);
+    return t / ns[nUnitType];
+}
