@@ -1818,7 +1818,7 @@ namespace Sys
         [global::System.Runtime.InteropServices.DllImportAttribute("USB5630E.DLL", EntryPoint = "USB5630E_DEV_CreateA")]
         public static extern System.IntPtr USB5630E_DEV_CreateA(string strIPAddr, int nSendTimeout, int nRecvTimeout);
 
-        [global::System.Runtime.InteropServices.DllImportAttribute("USB5630E.DLL", EntryPoint = "USB5630E_DEV_CreateW")]
+        [global::System.Runtime.InteropServices.DllImportAttribute("USB5630E.DLL", EntryPoint = "USB5630E_DEV_CreateW", CharSet = global::System.Runtime.InteropServices.CharSet.Unicode)]
         public static extern System.IntPtr USB5630E_DEV_CreateW(string strIPAddr, int nSendTimeout, int nRecvTimeout);
 
         /// <summary>

@@ -532,9 +532,19 @@ void *FN(DEV_CreateA)(const char *strIPAddr, int nSendTimeout, int nRecvTimeout)
     return c;
 }
 
-void *FN(DEV_CreateW)(const char *strIPAddr, int nSendTimeout, int nRecvTimeout)
+/* The W form takes the address in UTF-16; an IPv4 address is ASCII, at most 15 characters. */
+void *FN(DEV_CreateW)(const uint16_t *strIPAddr, int nSendTimeout, int nRecvTimeout)
 {
-    return FN(DEV_CreateA)(strIPAddr, nSendTimeout, nRecvTimeout);
+    char strIP[16];
+    size_t i = 0;
+    if (!strIPAddr)
+        return NULL;
+    for (; i < sizeof strIP - 1 && strIPAddr[i] && strIPAddr[i] < 128; i++)
+        strIP[i] = (char)strIPAddr[i];
+    if (strIPAddr[i])
+        return NULL;
+    strIP[i] = 0;
+    return FN(DEV_CreateA)(strIP, nSendTimeout, nRecvTimeout);
 }
 
 BOOL FN(GetNetCfgW)(void *hDevice, NET_INFO_W *pNetInfo)
