@@ -14,7 +14,7 @@ namespace Sys
         public static USB5630E_AI_PARAM AIParam;
 
         [DllImport("Kernel32.dll")]
-        public static extern int WaitForSingleObject(IntPtr hHandle, int dwMillisenconds);
+        public static extern int WaitForSingleObject(IntPtr hHandle, int dwMilliseconds);
 
         [DllImport("Kernel32.dll", CharSet = CharSet.Ansi)]
         public static extern IntPtr CreateEvent(string lpEventAttributes, bool bManualReset, bool bInitialState, string lpName);
