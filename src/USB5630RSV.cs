@@ -115,7 +115,7 @@ namespace Sys
 		[DllImport("USB5630.DLL")]
 		public static extern bool USB5630_DEV_SetPhysIdx(
 				IntPtr hDevice,
-				uint pPhysIdx
+				uint nPhysIdx
 				);
 
 
@@ -146,7 +146,7 @@ namespace Sys
 		[DllImport("USB5630.DLL")]
 		public static extern bool USB5630_DEV_SetUserPID(
 				IntPtr hDevice,
-				uint pUserPID
+				uint nUserPID
 				);
 
 		//------------------------------------------------------------------------------------
@@ -182,7 +182,7 @@ namespace Sys
 		//! 获取文件长度
 		[DllImport("USB5630.DLL")]
 		public static extern ulong USB5630_FILE_GetLength(
-				IntPtr hDevice	//! 文件句柄
+				IntPtr hFile	//! 文件句柄
 				);
 
 		//! 设置文件偏移
